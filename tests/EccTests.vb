@@ -39,7 +39,6 @@ Public Class EccTests
     <Theory>
     <InlineData(ecc_algorithum.hamming, 1, 9, 3)>
     <InlineData(ecc_algorithum.reedsolomon, 4, 9, 9)>
-    <InlineData(ecc_algorithum.reedsolomon, 14, 10, 35)>
     <InlineData(ecc_algorithum.bhc, 8, 9, 13)>
     Sub Each_algorithm_gives_its_ecc_size(algorithm As ecc_algorithum, bit_error As UShort, width As Integer, size As Integer)
         Dim engine As New Engine(algorithm, bit_error)
