@@ -19,6 +19,7 @@ Namespace ECC_LIB
         Dim algorithm As ecc_algorithum
         Dim bit_error As UShort
         Dim symbol_width As Integer = 9
+        Dim bch As New BinaryBHC
 
         ''' <summary>
         ''' GenerateECC returns its bytes in reverse order when set.
@@ -28,6 +29,7 @@ Namespace ECC_LIB
         Sub New(algorithm As ecc_algorithum, bit_error As UShort)
             Me.algorithm = algorithm
             Me.bit_error = bit_error
+            bch.PARITY_BITS = bit_error
         End Sub
 
         ''' <summary>
@@ -44,7 +46,7 @@ Namespace ECC_LIB
                 Case ecc_algorithum.reedsolomon
                     Return CUShort(Math.Ceiling(2 * bit_error * symbol_width / 8))
                 Case Else
-                    Return CUShort(New BinaryBHC With {.PARITY_BITS = bit_error}.GetEccSize)
+                    Return CUShort(bch.GetEccSize)
             End Select
         End Function
 
@@ -56,7 +58,7 @@ Namespace ECC_LIB
                 Case ecc_algorithum.reedsolomon
                     ecc = ReedSolomon(data)
                 Case Else
-                    ecc = New BinaryBHC With {.PARITY_BITS = bit_error}.GenerateECC(data)
+                    ecc = bch.GenerateECC(data)
             End Select
             If (REVERSE_ARRAY) Then Array.Reverse(ecc)
             Return ecc
