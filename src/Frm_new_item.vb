@@ -84,8 +84,8 @@ Public Class Frm_new_item
         Try
 
             Dim u_offset As UInt16
-            ' A failed conversion here or below ends in the catch, leaving the dialog open with no
-            ' message.
+            ' A failed conversion here or below ends in the catch, which shows its message and leaves
+            ' the dialog open.
             Dim u_length As UInt16 = CUShort(uiLength.Text)
 
             ' Hex needs a "0x" prefix; anything else is read as decimal.
@@ -142,7 +142,7 @@ Public Class Frm_new_item
             End If
 
         Catch ex As Exception
-            'Do nothing
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Error adding item")
         End Try
 
     End Sub

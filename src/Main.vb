@@ -190,6 +190,12 @@ Public Class Main
         ofd.Filter = bin_filetype & "|" & all_files
         If (ofd.ShowDialog() = Windows.Forms.DialogResult.OK) Then
             my_input_file = New FileInfo(ofd.FileName)
+            If (my_output_file IsNot Nothing AndAlso String.Equals(my_input_file.FullName, my_output_file.FullName, StringComparison.OrdinalIgnoreCase)) Then
+                MsgBox("Input and output can not be the same file", MsgBoxStyle.Critical, "Error!")
+                my_input_file = Nothing
+                Me.EnableNextButton()
+                Return
+            End If
             txt_input_file.Text = my_input_file.FullName.ToString
             txt_input_file.SelectionStart = txt_input_file.Text.Length
             Me.EnableNextButton()
@@ -208,10 +214,11 @@ Public Class Main
         sfd.Filter = bin_filetype & "|" & all_files
         If (sfd.ShowDialog() = Windows.Forms.DialogResult.OK) Then
             my_output_file = New FileInfo(sfd.FileName)
-            ' Full paths are compared as text, so the input file is never chosen as the output.
-            If (my_input_file IsNot Nothing AndAlso my_input_file.FullName.ToString = my_output_file.FullName.ToString) Then
+            ' Full paths are compared as text, ignoring letter case, so the input file is never chosen as the output.
+            If (my_input_file IsNot Nothing AndAlso String.Equals(my_input_file.FullName, my_output_file.FullName, StringComparison.OrdinalIgnoreCase)) Then
                 MsgBox("Input and output can not be the same file", MsgBoxStyle.Critical, "Error!")
                 my_output_file = Nothing
+                Me.EnableNextButton()
                 Return
             End If
             txt_output_file.Text = my_output_file.FullName.ToString
@@ -450,9 +457,9 @@ Public Class Main
     ''' bytes. For example, 2048 + 64 gives 2112 bytes.
     ''' </summary>
     Private Sub CreateInterlacedFile()
+        'create progress control
+        Dim pr_form As New Form With {.Width = 200, .Height = 50}
         Try
-            'create progress control
-            Dim pr_form As New Form With {.Width = 200, .Height = 50}
             Dim pb As New ProgressBar With {.Width = 196, .Location = New Point(2, 2)}
             Dim pic As New PictureBox With {.Width = 200, .Height = 50, .Location = New Point(0, 0)}
             Dim cmd As New Button With {.Width = 75, .Text = "Cancel", .Location = New Point(60, 26)}
@@ -517,6 +524,8 @@ Public Class Main
             End Using
             If Not OperationAbort Then MsgBox("File successfully interlaced", MsgBoxStyle.Information, "Utility complete")
         Catch ex As Exception
+            pr_form.Close()
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Error creating file")
         End Try
         CloseMe()
 
@@ -552,6 +561,7 @@ Public Class Main
 
             Return page
         Catch ex As Exception
+            Throw
         End Try
         Return Nothing
     End Function

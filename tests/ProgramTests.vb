@@ -71,14 +71,22 @@ Public Class ProgramTests
             Assert.False(main.cmd_next.Enabled)
 
             Dim output As String = TempPath()
+            ' Paths that differ only in letter case name the same file on Windows.
+            Dim output_upper As String = IO.Path.Combine(IO.Path.GetDirectoryName(output), IO.Path.GetFileName(output).ToUpper)
             Answer(AddressOf main.cmd_save_file.PerformClick,
                    Sub(f)
                        default_name = FileNameBox(f).Text
-                       ChooseFile(output)(f)
+                       ChooseFile(output_upper)(f)
                    End Sub)
             Assert.Equal("nand.boot.bin", default_name)
-            Assert.Equal(output, main.txt_output_file.Text)
+            Assert.Equal(output_upper, main.txt_output_file.Text)
             Assert.True(main.cmd_next.Enabled)
+
+            IO.File.WriteAllBytes(output, {})
+            captions = Answer(AddressOf main.cmd_open_file.PerformClick, ChooseFile(output))
+            Assert.Equal("Error!", captions.Last)
+            Assert.Null(my_input_file)
+            Assert.False(main.cmd_next.Enabled)
         End Using
     End Sub
 
@@ -156,6 +164,21 @@ Public Class ProgramTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Presses Create and waits until the main window closes; returns the captions of the forms shown.
+    ''' </summary>
+    Private Shared Function Create(main As Main) As List(Of String)
+        Return Answer(Sub()
+                          main.cmd_create.PerformClick()
+                          Dim deadline = Date.Now.AddSeconds(30)
+                          Do Until main.IsDisposed OrElse Date.Now > deadline
+                              Application.DoEvents()
+                              Threading.Thread.Sleep(10)
+                          Loop
+                      End Sub, Sub(progress)
+                               End Sub)
+    End Function
+
     <Fact>
     Sub Create_writes_each_page_with_its_pieces_ecc_and_0xFF_elsewhere()
         Dim data(699) As Byte
@@ -163,16 +186,7 @@ Public Class ProgramTests
         Dim output As String = TempPath()
         Dim main = OpenLayout(TempFile(data), output)
         AddLayout(main)
-        Dim captions = Answer(Sub()
-                                  main.cmd_create.PerformClick()
-                                  Dim deadline = Date.Now.AddSeconds(30)
-                                  Do Until main.IsDisposed OrElse Date.Now > deadline
-                                      Application.DoEvents()
-                                      Threading.Thread.Sleep(10)
-                                  Loop
-                              End Sub, Sub(progress)
-                                       End Sub)
-        Assert.Equal("Utility complete", captions.Last)
+        Assert.Equal("Utility complete", Create(main).Last)
         Assert.True(main.IsDisposed)
 
         Dim written = IO.File.ReadAllBytes(output)
@@ -187,6 +201,16 @@ Public Class ProgramTests
             Assert.Equal(hamming.GenerateECC(sector), page.Skip(512).Take(3))
             Assert.All(page.Skip(515), Sub(b) Assert.Equal(&HFF, b))
         Next
+    End Sub
+
+    <Fact>
+    Sub A_failed_create_is_reported()
+        Dim input As String = TempFile(New Byte(99) {})
+        Dim main = OpenLayout(input, TempPath())
+        AddLayout(main)
+        IO.File.Delete(input)
+        Assert.Equal("Error creating file", Create(main).Last)
+        Assert.True(main.IsDisposed)
     End Sub
 
     <Fact>
