@@ -190,7 +190,7 @@ Public Class Main
         ofd.Filter = bin_filetype & "|" & all_files
         If (ofd.ShowDialog() = Windows.Forms.DialogResult.OK) Then
             my_input_file = New FileInfo(ofd.FileName)
-            If (my_output_file IsNot Nothing AndAlso String.Equals(my_input_file.FullName, my_output_file.FullName, StringComparison.OrdinalIgnoreCase)) Then
+            If (Me.SameInputAndOutput()) Then
                 MsgBox("Input and output can not be the same file", MsgBoxStyle.Critical, "Error!")
                 my_input_file = Nothing
                 Me.EnableNextButton()
@@ -214,8 +214,7 @@ Public Class Main
         sfd.Filter = bin_filetype & "|" & all_files
         If (sfd.ShowDialog() = Windows.Forms.DialogResult.OK) Then
             my_output_file = New FileInfo(sfd.FileName)
-            ' Full paths are compared as text, ignoring letter case, so the input file is never chosen as the output.
-            If (my_input_file IsNot Nothing AndAlso String.Equals(my_input_file.FullName, my_output_file.FullName, StringComparison.OrdinalIgnoreCase)) Then
+            If (Me.SameInputAndOutput()) Then
                 MsgBox("Input and output can not be the same file", MsgBoxStyle.Critical, "Error!")
                 my_output_file = Nothing
                 Me.EnableNextButton()
@@ -226,6 +225,14 @@ Public Class Main
             Me.EnableNextButton()
         End If
     End Sub
+
+    ''' <summary>
+    ''' Full paths are compared as text, ignoring letter case, so the input file is never chosen as the output.
+    ''' </summary>
+    Private Function SameInputAndOutput() As Boolean
+        Return my_input_file IsNot Nothing AndAlso my_output_file IsNot Nothing AndAlso
+            String.Equals(my_input_file.FullName, my_output_file.FullName, StringComparison.OrdinalIgnoreCase)
+    End Function
 
     Private Sub EnableNextButton()
         If (my_output_file IsNot Nothing AndAlso
