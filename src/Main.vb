@@ -125,8 +125,7 @@ Public Class Main
             NAND_ECC_ENG = New ECC_LIB.Engine(ECC_LIB.ecc_algorithum.bhc, bit_err)
         End If
         NAND_ECC_ENG.REVERSE_ARRAY = cb_rs_reverse_data.Checked
-        Dim spare_bytes As UShort = NAND_ECC_ENG.GetEccByteSize
-        lbl_ecc_size.Text = "ECC data size: " & spare_bytes.ToString & " bytes"
+        lbl_ecc_size.Text = "ECC data size: " & NAND_ECC_ENG.GetEccByteSize.ToString & " bytes"
     End Sub
 
     Private Sub UpdatePageLabels()
@@ -196,7 +195,7 @@ Public Class Main
                 Me.EnableNextButton()
                 Return
             End If
-            txt_input_file.Text = my_input_file.FullName.ToString
+            txt_input_file.Text = my_input_file.FullName
             txt_input_file.SelectionStart = txt_input_file.Text.Length
             Me.EnableNextButton()
         End If
@@ -220,7 +219,7 @@ Public Class Main
                 Me.EnableNextButton()
                 Return
             End If
-            txt_output_file.Text = my_output_file.FullName.ToString
+            txt_output_file.Text = my_output_file.FullName
             txt_output_file.SelectionStart = txt_output_file.Text.Length
             Me.EnableNextButton()
         End If
@@ -407,9 +406,7 @@ Public Class Main
             Else
                 Dim inserted = False
                 For i = 0 To tmp_my_ec_items.Count - 1
-                    Dim cv As Integer = tmp_my_ec_items.Item(i).page_offset
-                    Dim csv As Integer = ec_item.page_offset
-                    If (csv <= cv) Then
+                    If (ec_item.page_offset <= tmp_my_ec_items.Item(i).page_offset) Then
                         tmp_my_ec_items.Insert(i, ec_item)
                         inserted = True
                         Exit For
@@ -514,8 +511,7 @@ Public Class Main
                             spare_segment.Add(ecc)
                         Next
 
-                        Dim tmp_s = Me.CreateInterlacedPage(main_segment, spare_segment)
-                        bw.Write(tmp_s)
+                        bw.Write(Me.CreateInterlacedPage(main_segment, spare_segment))
 
                         ' On the last page bytes_remain can drop below zero, which ends the loop.
                         bytes_remain -= buf.Length
