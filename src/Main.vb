@@ -547,26 +547,21 @@ Public Class Main
     ''' (0-based) uses layout items with index i + 1.
     ''' </summary>
     Private Function CreateInterlacedPage(pages As List(Of Byte()), ecc_segment As List(Of Byte())) As Byte()
-        Try
-            'create base segment filled with 0xFF
-            Dim page(my_page_size + my_obb_size - 1) As Byte
-            Utilities.Main.FillByteArray(page, &HFF)
-            'add main-array to base
-            For i = 0 To pages.Count - 1
-                Dim main_layout() As ec_item_cls = Me.GetMainLayout(i + 1)
-                For Each seg In main_layout
-                    Array.Copy(pages(i), seg.data_offset, page, seg.page_offset, seg.size)
-                Next
-                Dim spare_layout As ec_item_cls = Me.GetSpareLayout(i + 1)
-                Array.Copy(ecc_segment(i), 0, page, spare_layout.page_offset, ecc_segment(i).Length)
+        'create base segment filled with 0xFF
+        Dim page(my_page_size + my_obb_size - 1) As Byte
+        Utilities.Main.FillByteArray(page, &HFF)
+        'add main-array to base
+        For i = 0 To pages.Count - 1
+            Dim main_layout() As ec_item_cls = Me.GetMainLayout(i + 1)
+            For Each seg In main_layout
+                Array.Copy(pages(i), seg.data_offset, page, seg.page_offset, seg.size)
             Next
+            Dim spare_layout As ec_item_cls = Me.GetSpareLayout(i + 1)
+            Array.Copy(ecc_segment(i), 0, page, spare_layout.page_offset, ecc_segment(i).Length)
+        Next
 
 
-            Return page
-        Catch ex As Exception
-            Throw
-        End Try
-        Return Nothing
+        Return page
     End Function
 
     Private Function GetMainLayout(index As Integer) As ec_item_cls()
