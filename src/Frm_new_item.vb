@@ -109,7 +109,7 @@ Public Class Frm_new_item
 
             ' Both sides are bytes; with a 2048-byte page and 64 spare bytes, offset 2000 plus
             ' length 200 gives 2200 and is rejected.
-            If (u_offset + u_length) > (my_page_size + my_obb_size) Then
+            If (u_offset + u_length) > (my_page_size + my_spare_size) Then
                 MsgBox("The offset and data is larger than the total page size", MsgBoxStyle.Critical, "Error adding item")
                 Exit Sub
             Else

@@ -7,6 +7,6 @@ Module Globals
     Public my_output_file As IO.FileInfo
     Public my_ec_items As New List(Of ec_item_cls)
     Public my_page_size As UShort
-    Public my_obb_size As UShort
+    Public my_spare_size As UShort
     Public my_ecc_size As UShort
 End Module

@@ -290,7 +290,7 @@ Public Class Main
         cmd_create.Enabled = False
         cmd_add_item.Enabled = True
         my_page_size = GetPageSize()
-        my_obb_size = GetSpareSize()
+        my_spare_size = GetSpareSize()
         ' NAND_ECC_ENG must already exist. Main_Load creates it by checking rb_ECC_Hamming after
         ' FormLoaded is set.
         my_ecc_size = NAND_ECC_ENG.GetEccByteSize
@@ -457,7 +457,7 @@ Public Class Main
     End Sub
 
     ''' <summary>
-    ''' Each input page of my_page_size bytes becomes one output page of my_page_size + my_obb_size
+    ''' Each input page of my_page_size bytes becomes one output page of my_page_size + my_spare_size
     ''' bytes. For example, 2048 + 64 gives 2112 bytes.
     ''' </summary>
     Private Sub CreateInterlacedFile()
@@ -548,7 +548,7 @@ Public Class Main
     ''' </summary>
     Private Function CreateInterlacedPage(pages As List(Of Byte()), ecc_segment As List(Of Byte())) As Byte()
         'create base segment filled with 0xFF
-        Dim page(my_page_size + my_obb_size - 1) As Byte
+        Dim page(my_page_size + my_spare_size - 1) As Byte
         Utilities.Main.FillByteArray(page, &HFF)
         'add main-array to base
         For i = 0 To pages.Count - 1
